@@ -283,7 +283,7 @@ Public Class Form1
         sc = c.ServicesDependedOn
         lstServices.Items.Clear()
         If sc.Length() = 0 Then
-            lstServices.Items.Add("No Services Depend on this Service")
+            lstServices.Items.Add("This service has no dependencies")
             ' Disabling the list keeps the placeholder text from being selected and copied into
             ' txtService as a service name.
             lstServices.Enabled = False
@@ -304,7 +304,7 @@ Public Class Form1
         sc = c.DependentServices
         lstServices.Items.Clear()
         If sc.Length() = 0 Then
-            lstServices.Items.Add("This service has no dependencies")
+            lstServices.Items.Add("No Services Depend on this Service")
             lstServices.Enabled = False
         Else
             For Each s In sc
