@@ -251,10 +251,10 @@ Public Class Form1
 
             Dim ServiceController As New ServiceController()
             ServiceController.ServiceName = Trim(txtService.Text)
-            ' Blocks the UI thread with no timeout until the service reports Stopped. A service
+            ' Blocks the UI thread for up to 30 s until the service reports Stopped. A service
             ' that was already stopped passes straight through, so Restart also starts a stopped
-            ' service.
-            ServiceController.WaitForStatus(ServiceControllerStatus.Stopped)
+            ' service; one that does not stop in time (paused, say) shows "Error".
+            ServiceController.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
             StartService()
             ServiceController.Close()
         Catch
@@ -277,40 +277,52 @@ Public Class Form1
     Sub ServicesDependedOn()
         lstServices.Enabled = True
 
-        Dim c As New ServiceController(txtService.Text)
-        Dim sc As ServiceController()
-        Dim s As ServiceController
-        sc = c.ServicesDependedOn
-        lstServices.Items.Clear()
-        If sc.Length() = 0 Then
-            lstServices.Items.Add("This service has no dependencies")
-            ' Disabling the list keeps the placeholder text from being selected and copied into
-            ' txtService as a service name.
-            lstServices.Enabled = False
-        Else
-            For Each s In sc
-                lstServices.Items.Add(s.ServiceName)
-            Next
-        End If
+        Try
+            Dim c As New ServiceController(txtService.Text)
+            Dim sc As ServiceController()
+            Dim s As ServiceController
+            sc = c.ServicesDependedOn
+            lstServices.Items.Clear()
+            If sc.Length() = 0 Then
+                lstServices.Items.Add("This service has no dependencies")
+                ' Disabling the list keeps the placeholder text from being selected and copied into
+                ' txtService as a service name.
+                lstServices.Enabled = False
+            Else
+                For Each s In sc
+                    lstServices.Items.Add(s.ServiceName)
+                    s.Close()
+                Next
+            End If
+            c.Close()
+        Catch
+            lblStatus.Text = "Error"
+        End Try
     End Sub
 
     Sub DependentServices()
 
         lstServices.Enabled = True
 
-        Dim c As New ServiceController(txtService.Text)
-        Dim sc As ServiceController()
-        Dim s As ServiceController
-        sc = c.DependentServices
-        lstServices.Items.Clear()
-        If sc.Length() = 0 Then
-            lstServices.Items.Add("No Services Depend on this Service")
-            lstServices.Enabled = False
-        Else
-            For Each s In sc
-                lstServices.Items.Add(s.ServiceName)
-            Next
-        End If
+        Try
+            Dim c As New ServiceController(txtService.Text)
+            Dim sc As ServiceController()
+            Dim s As ServiceController
+            sc = c.DependentServices
+            lstServices.Items.Clear()
+            If sc.Length() = 0 Then
+                lstServices.Items.Add("No Services Depend on this Service")
+                lstServices.Enabled = False
+            Else
+                For Each s In sc
+                    lstServices.Items.Add(s.ServiceName)
+                    s.Close()
+                Next
+            End If
+            c.Close()
+        Catch
+            lblStatus.Text = "Error"
+        End Try
     End Sub
 
     Private Sub btnViewList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnViewList.Click

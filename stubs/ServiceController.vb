@@ -76,8 +76,10 @@ Namespace System.ServiceProcess
         Public Sub Close()
         End Sub
 
-        Public Sub WaitForStatus(ByVal desiredStatus As ServiceControllerStatus)
+        Public Sub WaitForStatus(ByVal desiredStatus As ServiceControllerStatus, ByVal timeout As TimeSpan)
+            Dim until As Date = Now.Add(timeout)
             Do While Status <> desiredStatus
+                If Now > until Then Throw New TimeoutException("Service " & ServiceName & " did not reach " & desiredStatus.ToString() & ".")
                 Threading.Thread.Sleep(250)
             Loop
         End Sub

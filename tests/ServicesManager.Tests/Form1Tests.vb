@@ -83,6 +83,11 @@ Public Class Form1Tests
         f.btnRestart.PerformClick()
         Assert.Equal("Running", StateOf("HTTP"))
         Assert.Equal("", f.lblStatus.Text)
+        ' A paused service never stops: the wait gives up after 30 s instead of freezing the window.
+        f.txtService.Text = "BITS"
+        f.btnRestart.PerformClick()
+        Assert.Equal("Error", f.lblStatus.Text)
+        Assert.Equal("Paused", StateOf("BITS"))
     End Sub
 
     <Fact>
@@ -114,6 +119,9 @@ Public Class Form1Tests
         f.btnShowDependsOn.PerformClick()
         Assert.Equal({"RPCSS", "HTTP"}, Items(f))
         Assert.Equal(Color.Navy, f.btnShowDependsOn.ForeColor)
+        f.txtService.Text = ""
+        f.btnShowDependsOn.PerformClick()
+        Assert.Equal("Error", f.lblStatus.Text)
     End Sub
 
     <Fact>
@@ -122,6 +130,9 @@ Public Class Form1Tests
         f.btnShowDependentServices.PerformClick()
         Assert.Equal({"Spooler", "BITS"}, Items(f))
         Assert.Equal(Color.Navy, f.btnShowDependentServices.ForeColor)
+        f.txtService.Text = "NoSuchService"
+        f.btnShowDependentServices.PerformClick()
+        Assert.Equal("Error", f.lblStatus.Text)
     End Sub
 
     <Fact>
