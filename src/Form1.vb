@@ -249,14 +249,14 @@ Public Class Form1
         Try
             StopService()
 
-            Dim ServiceController As New ServiceController()
-            ServiceController.ServiceName = Trim(txtService.Text)
+            Dim oService As New ServiceController()
+            oService.ServiceName = Trim(txtService.Text)
             ' Blocks the UI thread for up to 30 s until the service reports Stopped. A service
             ' that was already stopped passes straight through, so Restart also starts a stopped
             ' service; one that does not stop in time (paused, say) shows "Error".
-            ServiceController.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
+            oService.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30))
             StartService()
-            ServiceController.Close()
+            oService.Close()
         Catch
             lblStatus.Text = "Error"
         End Try
