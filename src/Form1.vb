@@ -120,9 +120,7 @@ Public Class Form1
             'get service and remove spaces
             oService.ServiceName = Trim(txtService.Text)
             'get current long service status
-            Dim status As String
-            status = oService.Status.ToString
-            lblStatus.Text = status
+            lblStatus.Text = oService.Status.ToString
 
             ' Matches the enum names returned by Status.ToString. Pending or paused states show in
             ' black.
