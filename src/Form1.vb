@@ -194,12 +194,12 @@ Public Class Form1
     Function ShowFormIcon()
         Me.Show()
         NotifyIcon1.Visible = False
-        ' Setting Normal raises Resize, but SendtoTray acts only on Minimized, so the form stays
+        ' Setting Normal raises Resize, but SendToTray acts only on Minimized, so the form stays
         ' shown.
         WindowState = FormWindowState.Normal
     End Function
 
-    Sub SendtoTray()
+    Sub SendToTray()
         'Define form states for resize event
         If WindowState = FormWindowState.Minimized Then
             'Set tray stuff
