@@ -191,13 +191,13 @@ Public Class Form1
         txtService.Text = GetSetting("Services", "Settings", "ServiceName")
     End Sub
 
-    Function ShowFormIcon()
+    Sub ShowFormIcon()
         Me.Show()
         NotifyIcon1.Visible = False
         ' Setting Normal raises Resize, but SendToTray acts only on Minimized, so the form stays
         ' shown.
         WindowState = FormWindowState.Normal
-    End Function
+    End Sub
 
     Sub SendToTray()
         'Define form states for resize event
